@@ -1,0 +1,197 @@
+Imports System.ComponentModel
+
+<Serializable()> _
+Public Class CardCard
+    Public Delegate Sub CardSizeChangeEventHandler()
+
+    Event CardSizeChange As CardSizeChangeEventHandler
+
+    Enum CardSide
+        Inside
+        Outside
+    End Enum
+
+
+
+    Enum CardLook
+        None
+        Vertical
+        Horizontal
+    End Enum
+
+
+    Private m_size As String
+
+    <Category("Card"), TypeConverter(GetType(CardSizeConverter))> _
+    Public ReadOnly Property CardSize() As String
+        Get
+            Return m_size
+        End Get
+    End Property
+
+    Private m_look As CardLook = CardLook.Vertical
+    <Category("Card")> _
+    Public Property Fold() As CardLook
+        Get
+            Return m_look
+        End Get
+        Set(ByVal Value As CardLook)
+            m_look = Value
+            RaiseEvent CardSizeChange()
+
+        End Set
+    End Property
+
+    Private m_side As CardSide
+    <Category("Card")> _
+    Public Property Side() As CardSide
+        Get
+            Return m_side
+        End Get
+        Set(ByVal Value As CardSide)
+            m_side = Value
+            RaiseEvent CardSizeChange()
+        End Set
+    End Property
+
+    Private m_author As String
+    <Category("Business Information")> _
+    Public Property Author() As String
+        Get
+            Return m_author
+        End Get
+        Set(ByVal Value As String)
+            m_author = Value
+        End Set
+    End Property
+
+
+    Private m_price As Single
+    <Category("Business Information")> _
+    Public Property Price() As Single
+        Get
+            Return m_price
+        End Get
+        Set(ByVal Value As Single)
+            m_price = Value
+        End Set
+    End Property
+
+    Private m_screenSize As SizeF
+    <Browsable(False)> _
+    Public ReadOnly Property ScreenSize() As SizeF
+        Get
+            Return m_screenSize
+        End Get
+    End Property
+
+    Public Sub New()
+        m_size = "5.5"" x 4.25"""
+    End Sub
+
+    Public FrontObjects As New ArrayList
+    Public BackObjects As New ArrayList
+
+    Public Function Clone() As CardCard
+
+        Dim card As New CardCard
+        With card
+            .Side = m_side
+            .m_size = m_size
+            .m_look = m_look
+            .m_author = m_author
+            .m_price = m_price
+            .m_background1 = m_background1
+            .m_background2 = m_background2
+            .m_background3 = m_background3
+            .m_background4 = m_background4
+
+            For Each obj As CardObject In FrontObjects
+                .FrontObjects.Add(obj.Clone)
+            Next
+
+            For Each obj As CardObject In BackObjects
+                .BackObjects.Add(obj.Clone)
+            Next
+
+        End With
+        Return card
+    End Function
+
+    Public Sub SaveAs(ByVal in_fileName As String)
+        Dim stream As System.IO.FileStream = Nothing
+        Try
+            stream = System.IO.File.OpenWrite(in_fileName)
+            Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            formatter.Serialize(stream, Clone)
+        Catch e As Exception
+
+        Finally
+            If Not stream Is Nothing Then
+                stream.Close()
+            End If
+        End Try
+    End Sub
+
+    Public Shared Function Load(ByVal in_fileName As String) As CardCard
+        Dim stream As System.IO.FileStream = Nothing
+        Try
+            stream = System.IO.File.OpenRead(in_fileName)
+            Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            Load = CType(formatter.Deserialize(stream), CardCard)
+        Catch e As Exception
+
+        Finally
+            If Not stream Is Nothing Then
+                stream.Close()
+            End If
+        End Try
+
+    End Function
+
+    Private m_background1 As Image
+    Private m_background2 As Image
+    Private m_background3 As Image
+    Private m_background4 As Image
+
+    <Browsable(False)> _
+    Public Property Background1() As Image
+        Get
+            Return m_background1
+        End Get
+        Set(ByVal Value As Image)
+            m_background1 = Value
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Public Property Background2() As Image
+        Get
+            Return m_background2
+        End Get
+        Set(ByVal Value As Image)
+            m_background2 = Value
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Public Property Background3() As Image
+        Get
+            Return m_background3
+        End Get
+        Set(ByVal Value As Image)
+            m_background3 = Value
+        End Set
+    End Property
+
+    <Browsable(False)> _
+    Public Property Background4() As Image
+        Get
+            Return m_background4
+        End Get
+        Set(ByVal Value As Image)
+            m_background4 = Value
+        End Set
+    End Property
+
+End Class
