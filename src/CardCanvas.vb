@@ -371,6 +371,144 @@ Partial Friend Class CardCanvas
         ' Flip is only offered for a horizontal fold. This check is repeated wherever the card
         ' changes.
         mnuFlip.Enabled = m_card.Fold = CardCard.CardLook.Horizontal
+        ' The card's inches are shown at the screen's resolution; setting the size draws the card.
+        Dim g As Graphics = CreateGraphics()
+        m_dpix = g.DpiX
+        m_dpiy = g.DpiY
+        g.Dispose()
+        m_card.CardSize = m_card.CardSize
+    End Sub
+
+    ''' <summary>
+    ''' Every press records downX and downY for the canvas menu. Airbrush mode makes the pressed
+    ''' colour of the selected picture transparent. Otherwise a press on the resize cursor starts
+    ''' a resize, a press inside the band selection or on an object starts a move, and a press on
+    ''' empty canvas starts a band.
+    ''' </summary>
+    Private Sub picCanvas_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        downX = e.X
+        downY = e.Y
+        If e.Button <> MouseButtons.Left Then Return
+        If m_mode = enumDrawMode.Airbrush Then
+            MakeTransparent(e.X, e.Y)
+            Return
+        End If
+
+        m_down = True
+        m_startPoint = New PointF(e.X, e.Y)
+        m_endX = e.X
+        m_endY = e.Y
+        If Cursor Is Cursors.Arrow = False Then Return
+
+        If TypeOf m_selectedObj Is CardSelection Then
+            SetNewSelection(e.X, e.Y)
+        End If
+        If m_moveSelect = False Then
+            Dim obj As CardObject = HitTest(e.X, e.Y)
+            If obj Is Nothing = False Then
+                Selection = obj
+                m_moveSelect = True
+            End If
+        End If
+    End Sub
+
+    Private Sub picCanvas_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+        RaiseEvent CursorPosition(e.X, e.Y)
+        If m_down = False Then
+            If m_selectedObj Is Nothing = False AndAlso TypeOf m_selectedObj Is CardSelection = False Then
+                setCursor(e.X, e.Y)
+            Else
+                Cursor = Cursors.Arrow
+            End If
+        ElseIf m_moveSelect Then
+            DrawMovingBox(e.X, e.Y)
+        ElseIf Cursor Is Cursors.Arrow Then
+            ' The band is drawn on the screen; the one drawn before is drawn again to erase it.
+            If m_selectionBox.IsEmpty = False Then
+                ControlPaint.DrawReversibleFrame(m_selectionBox, Color.DimGray, FrameStyle.Dashed)
+            End If
+            m_endX = e.X
+            m_endY = e.Y
+            m_selectionBox = picCanvas.RectangleToScreen(Rectangle.FromLTRB(Math.Min(m_startPoint.X, m_endX), Math.Min(m_startPoint.Y, m_endY), Math.Max(m_startPoint.X, m_endX), Math.Max(m_startPoint.Y, m_endY)))
+            ControlPaint.DrawReversibleFrame(m_selectionBox, Color.DimGray, FrameStyle.Dashed)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Ends what the press started: a move, a resize, a new object over the band in Draw mode,
+    ''' or a band selection in Select mode.
+    ''' </summary>
+    Private Sub picCanvas_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If m_down = False Then Return
+        m_down = False
+        If m_moveSelect Then
+            SetNewSelection(e.X, e.Y)
+        ElseIf Cursor Is Cursors.Arrow = False Then
+            ResizeSelection(e.X - m_startPoint.X, e.Y - m_startPoint.Y)
+        Else
+            If m_selectionBox.IsEmpty = False Then
+                ControlPaint.DrawReversibleFrame(m_selectionBox, Color.DimGray, FrameStyle.Dashed)
+                m_selectionBox = Rectangle.Empty
+            End If
+            If m_mode = enumDrawMode.Select Then
+                SetNewSelection(e.X, e.Y)
+            ElseIf e.X <> m_startPoint.X OrElse e.Y <> m_startPoint.Y Then
+                Dim obj As CardObject = CreateObject(New PointF(Math.Min(m_startPoint.X, e.X), Math.Min(m_startPoint.Y, e.Y)), _
+                    New SizeF(Math.Abs(e.X - m_startPoint.X), Math.Abs(e.Y - m_startPoint.Y)))
+                Selection = obj
+                Draw()
+                DrawMode = enumDrawMode.Select
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Moves the edge of the selected object that m_resizeMode names by the drag.
+    ''' </summary>
+    Private Sub ResizeSelection(ByVal in_dx As Single, ByVal in_dy As Single)
+        With m_selectedObj
+            Select Case m_resizeMode
+                Case CardObject.enumResizeMode.Top
+                    .Location = New PointF(.Location.X, .Location.Y + in_dy)
+                    .Size = New SizeF(.Size.Width, .Size.Height - in_dy)
+                Case CardObject.enumResizeMode.Bottom
+                    .Size = New SizeF(.Size.Width, .Size.Height + in_dy)
+                Case CardObject.enumResizeMode.Left
+                    .Location = New PointF(.Location.X + in_dx, .Location.Y)
+                    .Size = New SizeF(.Size.Width - in_dx, .Size.Height)
+                Case CardObject.enumResizeMode.Right
+                    .Size = New SizeF(.Size.Width + in_dx, .Size.Height)
+            End Select
+        End With
+        Draw()
+    End Sub
+
+    ''' <summary>
+    ''' Makes the colour of the selected picture's pixel under (in_x, in_y) transparent. The
+    ''' picture is stretched over the object and turned with it.
+    ''' </summary>
+    Private Sub MakeTransparent(ByVal in_x As Integer, ByVal in_y As Integer)
+        If TypeOf m_selectedObj Is CardImage = False Then Return
+        Dim img As CardImage = CType(m_selectedObj, CardImage)
+        Dim bmp As Bitmap = TryCast(img.Picture, Bitmap)
+        If bmp Is Nothing Then Return
+
+        Dim pts() As PointF = {New PointF(in_x, in_y)}
+        Dim turn As New Drawing2D.Matrix()
+        turn.RotateAt(-img.Rotation, img.Location)
+        turn.TransformPoints(pts)
+        Dim px As Integer = Math.Floor((pts(0).X - img.Location.X) * bmp.Width / img.Size.Width)
+        Dim py As Integer = Math.Floor((pts(0).Y - img.Location.Y) * bmp.Height / img.Size.Height)
+        If px >= 0 AndAlso px < bmp.Width AndAlso py >= 0 AndAlso py < bmp.Height Then
+            bmp.MakeTransparent(bmp.GetPixel(px, py))
+            Draw()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' picCanvas paints the card from its own image; the control has nothing more to paint.
+    ''' </summary>
+    Private Sub CardCanvas_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
     End Sub
 
     ''' <summary>
@@ -539,9 +677,10 @@ Partial Friend Class CardCanvas
     End Sub
 
     Public Sub LoadFile(ByVal in_fileName As String)
-        'open file
-        m_card = CardCard.Load(in_fileName)
-        If m_card Is Nothing = False Then
+        'open file; a file that is no card leaves the current card as it was
+        Dim card As CardCard = CardCard.Load(in_fileName)
+        If card Is Nothing = False Then
+            m_card = card
             m_name = in_fileName
             ' Assigning CardSize to itself makes the card run its setter again. m_card is
             ' WithEvents and the handler is now bound to the new card, so any CardSizeChange it

@@ -22,11 +22,23 @@ Public Class CardCard
 
     Private m_size As String
 
+    ''' <summary>
+    ''' Width by height in inches, such as 5.5" x 4.25". A text that is no size throws from the
+    ''' parse, and the card keeps its size.
+    ''' </summary>
     <Category("Card"), TypeConverter(GetType(CardSizeConverter))> _
-    Public ReadOnly Property CardSize() As String
+    Public Property CardSize() As String
         Get
             Return m_size
         End Get
+        Set(ByVal Value As String)
+            Dim parts() As String = Value.Split("x"c)
+            Dim width As Single = Single.Parse(parts(0).Trim().Trim(""""c), Globalization.CultureInfo.InvariantCulture)
+            Dim height As Single = Single.Parse(parts(1).Trim().Trim(""""c), Globalization.CultureInfo.InvariantCulture)
+            m_size = Value
+            m_screenSize = New SizeF(width, height)
+            RaiseEvent CardSizeChange()
+        End Set
     End Property
 
     Private m_look As CardLook = CardLook.Vertical

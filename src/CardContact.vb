@@ -32,7 +32,7 @@ Public Class CardContact
         End Get
         Set(ByVal Value As String)
             m_format = Value
-            Text = m_title & " $" & m_format
+            Text = m_title & " $" & m_format & "$"
             RaiseUpdateEvent()
         End Set
     End Property

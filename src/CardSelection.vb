@@ -34,6 +34,10 @@ Public Class CardSelection
         m_objs.Clear()
     End Sub
 
+    Public Sub New()
+        MyBase.New(New PointF(0, 0), New SizeF(0, 0))
+    End Sub
+
     Public Sub New(ByVal in_location As PointF, ByVal in_size As SizeF)
         MyBase.New(in_location, in_size)
     End Sub

@@ -94,10 +94,10 @@ Public Class CardShape
                     m_graphPath.AddEllipse(New Rectangle(0, 0, 100, 100))
                     m_property = New ArcProperty(0, 0)
                 Case "Arc"
-                    m_graphPath.AddArc(New Rectangle(0, 0, 100, 100), 0, 60)
+                    m_graphPath.AddArc(New Rectangle(0, 0, 100, 100), 30, 60)
                     m_property = New ArcProperty(30, 60)
                 Case "Pie"
-                    m_graphPath.AddPie(New Rectangle(0, 0, 100, 100), 0, 60)
+                    m_graphPath.AddPie(New Rectangle(0, 0, 100, 100), 30, 60)
                     m_property = New ArcProperty(30, 60)
                 Case "Line"
                     m_graphPath.AddLine(0, 0, 100, 100)
@@ -199,6 +199,41 @@ Public Class CardShape
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The path is made in a 100 x 100 box; it is scaled to Size, turned by Rotation and placed at
+    ''' Location.
+    ''' </summary>
+    Public Overrides Sub Draw(ByVal in_graph As System.Drawing.Graphics)
+        Dim path As GraphicsPath = CType(m_graphPath.Clone(), GraphicsPath)
+        Dim place As New Matrix()
+        place.Translate(Location.X, Location.Y)
+        place.Rotate(Rotation)
+        place.Scale(Size.Width / 100, Size.Height / 100)
+        path.Transform(place)
+
+        Dim fill As Brush
+        If m_gradient Then
+            fill = New LinearGradientBrush(New RectangleF(Location, Size), m_fillColor, m_gradientColor, m_gradientMode)
+        Else
+            fill = New SolidBrush(m_fillColor)
+        End If
+        in_graph.FillPath(fill, path)
+        in_graph.DrawPath(New Pen(m_color, m_width), path)
+        fill.Dispose()
+        path.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The path is not saved, so a shape read back from a file makes it again from its kind and
+    ''' arc property.
+    ''' </summary>
+    <Runtime.Serialization.OnDeserialized()> _
+    Private Sub RestorePath(ByVal in_context As Runtime.Serialization.StreamingContext)
+        Dim arc As ArcProperty = m_property
+        Shape = m_type
+        [Property] = arc
+    End Sub
+
     Public Overrides Function Clone() As CardObject
         Dim obj As New CardShape(Me.Location, Me.Size)
         obj.Layer = Layer
@@ -206,9 +241,9 @@ Public Class CardShape
         obj.GradientColor = GradientColor
         obj.GradientMode = GradientMode
         obj.BorderColor = BorderColor
+        obj.Shape = Shape
         obj.Property = [Property]
         obj.Rotation = Rotation
-        obj.Shape = Shape
         obj.Gradient = Gradient
         obj.m_width = Me.m_width
         Return obj

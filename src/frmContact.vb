@@ -19,9 +19,9 @@ Public Class frmContact
             m_contacts = Value
             lstContact.Items.Clear()
             Dim item As Contact
-            ' The list box holds the very items of Value.m_contacts, so edits made below reach
+            ' The list box holds the very items of Value.ContactList, so edits made below reach
             ' what Save writes.
-            For Each item In Value.m_contacts
+            For Each item In Value.ContactList
                 lstContact.Items.Add(item)
             Next
         End Set
@@ -40,7 +40,7 @@ Public Class frmContact
         ' The list box is sorted, so Add returns the new item's sorted index; selecting it lets
         ' the next line read the same object back.
         lstContact.SelectedIndex = lstContact.Items.Add(New Contact)
-        m_contacts.m_contacts.Add(lstContact.SelectedItem)
+        m_contacts.ContactList.Add(lstContact.SelectedItem)
     End Sub
 
     Private Sub lstContact_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstContact.SelectedIndexChanged
@@ -104,7 +104,7 @@ Public Class frmContact
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
         ' This must come first: once the list box drops the item, SelectedItem no longer refers to
         ' it.
-        m_contacts.m_contacts.Remove(lstContact.SelectedItem)
+        m_contacts.ContactList.Remove(lstContact.SelectedItem)
         With CType(lstContact.SelectedItem, Contact)
             lstContact.Items.Remove(CType(lstContact.SelectedItem, Contact))
         End With
