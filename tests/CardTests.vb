@@ -167,14 +167,4 @@ Public Class CardTests
         Assert.False(HasColour(inside, Color.Blue))
         Assert.False(IO.File.Exists(pages & "-3.png"))
     End Sub
-
-    Private Function HasColour(ByVal in_page As Bitmap, ByVal in_colour As Color) As Boolean
-        For x As Integer = 0 To in_page.Width - 1
-            For y As Integer = 0 To in_page.Height - 1
-                Dim c As Color = in_page.GetPixel(x, y)
-                If Math.Abs(CInt(c.R) - in_colour.R) + Math.Abs(CInt(c.G) - in_colour.G) + Math.Abs(CInt(c.B) - in_colour.B) < 60 Then Return True
-            Next
-        Next
-        Return False
-    End Function
 End Class

@@ -41,4 +41,18 @@ Module Helpers
     Function CanvasImage(ByVal in_form As Form1) As Bitmap
         Return CType(in_form.CardCanvas1.picCanvas.Image, Bitmap)
     End Function
+
+    ''' <summary>
+    ''' Whether a pixel of in_image within in_area lies near in_colour.
+    ''' </summary>
+    Function HasColour(ByVal in_image As Bitmap, ByVal in_colour As Color, Optional ByVal in_area As Rectangle = Nothing) As Boolean
+        If in_area.IsEmpty Then in_area = New Rectangle(Point.Empty, in_image.Size)
+        For x As Integer = in_area.Left To in_area.Right - 1
+            For y As Integer = in_area.Top To in_area.Bottom - 1
+                Dim c As Color = in_image.GetPixel(x, y)
+                If Math.Abs(CInt(c.R) - in_colour.R) + Math.Abs(CInt(c.G) - in_colour.G) + Math.Abs(CInt(c.B) - in_colour.B) < 60 Then Return True
+            Next
+        Next
+        Return False
+    End Function
 End Module
