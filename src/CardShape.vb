@@ -39,7 +39,7 @@ Public Class CardShape
     End Property
     Private m_property As ArcProperty
 
-    <Category("Shape")> _
+    <Category("Shape Style")> _
     Public Property BorderWidth() As Integer
         Get
             Return m_width
@@ -50,7 +50,7 @@ Public Class CardShape
         End Set
     End Property
 
-    <Category("Shape")> _
+    <Category("Shape Style")> _
     Public Property BorderColor() As Color
         Get
             Return m_color
@@ -62,7 +62,7 @@ Public Class CardShape
     End Property
 
     Private m_fillColor As Color = Drawing.Color.White
-    <Category("Shape")> _
+    <Category("Shape Style")> _
     Public Property FillColor() As Color
         Get
             Return m_fillColor
@@ -74,7 +74,7 @@ Public Class CardShape
     End Property
 
 
-    <Category("Shape"), TypeConverter(GetType(ShapeConverter))> _
+    <Category("Shape Style"), TypeConverter(GetType(ShapeConverter))> _
     Public Property Shape() As String
         Get
             Return m_type

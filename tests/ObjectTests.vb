@@ -62,6 +62,33 @@ Public Class ObjectTests
     End Sub
 
     <Fact>
+    Sub PropertyGridShowsTheShapeStyleRows()
+        Dim form As Form1 = ShowForm1()
+        Try
+            form.mnuInsertShape.PerformClick()
+            Dim item As GridItem = form.propCard.SelectedGridItem
+            Do While item.Parent Is Nothing = False
+                item = item.Parent
+            Loop
+            Dim labels As New ArrayList
+            Dim items As New Queue()
+            items.Enqueue(item)
+            Do While items.Count > 0
+                item = items.Dequeue()
+                labels.Add(item.Label)
+                For Each child As GridItem In item.GridItems
+                    items.Enqueue(child)
+                Next
+            Loop
+            For Each name As String In New String() {"BorderWidth", "BorderColor", "FillColor", "Shape"}
+                Assert.Contains(name, labels.ToArray())
+            Next
+        Finally
+            form.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Sub TurnedTextAndPictureDrawAndAreFoundInsideTheirTurnedFrame()
         Dim form As Form1 = ShowForm1()
         Try
