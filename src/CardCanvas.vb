@@ -632,7 +632,13 @@ Partial Friend Class CardCanvas
 
     Public Sub Delete()
         If m_selectedObj Is Nothing = False Then
-            m_objects.Remove(m_selectedObj)
+            If TypeOf m_selectedObj Is CardSelection Then
+                For Each obj As CardObject In CType(m_selectedObj, CardSelection).SelectedObjects
+                    m_objects.Remove(obj)
+                Next
+            Else
+                m_objects.Remove(m_selectedObj)
+            End If
             Selection = Nothing
             Draw()
         End If
@@ -648,9 +654,24 @@ Partial Friend Class CardCanvas
     Public Sub Paste()
         If m_copiedObject Is Nothing = False Then
             Dim obj As CardObject = m_copiedObject.Clone
-            ' Every paste lands at (10, 10), so repeated pastes stack on top of each other.
-            obj.Location = New PointF(10, 10)
-            m_objects.Add(obj)
+            ' Every paste lands at (10, 10), so repeated pastes stack on top of each other. The
+            ' objects of a band selection go onto the card moved together so that their smallest
+            ' X and Y are 10; the selection itself goes on no list.
+            If TypeOf obj Is CardSelection Then
+                Dim item As CardObject
+                Dim minX As Single = Single.MaxValue, minY As Single = Single.MaxValue
+                For Each item In CType(obj, CardSelection).SelectedObjects
+                    minX = Math.Min(minX, item.Location.X)
+                    minY = Math.Min(minY, item.Location.Y)
+                Next
+                For Each item In CType(obj, CardSelection).SelectedObjects
+                    item.Location = New PointF(item.Location.X + 10 - minX, item.Location.Y + 10 - minY)
+                    m_objects.Add(item)
+                Next
+            Else
+                obj.Location = New PointF(10, 10)
+                m_objects.Add(obj)
+            End If
             Selection = obj
             Draw()
         End If

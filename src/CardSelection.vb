@@ -1,8 +1,14 @@
 Public Class CardSelection
     Inherits CardObject
+    ''' <summary>
+    ''' A new band selection that holds a clone of each selected object.
+    ''' </summary>
     Public Overrides Function Clone() As CardObject
-        Dim s As CardObject
-
+        Dim s As New CardSelection
+        Dim obj As CardObject
+        For Each obj In m_objs
+            s.Add(obj.Clone)
+        Next
         Return s
     End Function
 

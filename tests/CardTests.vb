@@ -48,6 +48,51 @@ Public Class CardTests
     End Sub
 
     <Fact>
+    Sub CopyPasteOfABandPutsCopiesAtTenTenAndDeleteTakesThemOff()
+        Dim form As Form1 = ShowForm1()
+        Try
+            Dim colours() As Color = {Color.Red, Color.Blue, Color.Green}
+            Dim places() As PointF = {New PointF(50, 120), New PointF(130, 150), New PointF(300, 120)}
+            Dim sizes() As SizeF = {New SizeF(40, 40), New SizeF(30, 50), New SizeF(40, 40)}
+            Dim originals(2) As CardShape
+            For i As Integer = 0 To 2
+                form.mnuInsertShape.PerformClick()
+                originals(i) = form.CardCanvas1.Selection
+                originals(i).FillColor = colours(i)
+                originals(i).Size = sizes(i)
+                originals(i).Location = places(i)
+            Next
+            form.CardCanvas1.DrawMode = CardCanvas.enumDrawMode.Select
+            Mouse(form.CardCanvas1.picCanvas, "MouseMove", 40, 110)
+            Drag(form.CardCanvas1.picCanvas, New Point(40, 110), New Point(200, 210))
+            form.MenuItem16.PerformClick()
+            form.MenuItem17.PerformClick()
+
+            Dim objects As ArrayList = form.CardCanvas1.Card.BackObjects
+            Assert.Equal(5, objects.Count)
+            Dim band As CardSelection = form.CardCanvas1.Selection
+            Assert.Equal(2, band.SelectedObjects.Count)
+            For Each copy As CardShape In band.SelectedObjects
+                Dim i As Integer = Array.IndexOf(colours, copy.FillColor)
+                Assert.InRange(i, 0, 1)
+                Assert.DoesNotContain(copy, originals)
+                Assert.Contains(copy, objects.ToArray())
+                Assert.Equal(sizes(i), copy.Size)
+                Assert.Equal(New PointF(places(i).X - 40, places(i).Y - 110), copy.Location)
+            Next
+
+            form.MenuItem18.PerformClick()
+            Assert.Equal(3, objects.Count)
+            For i As Integer = 0 To 2
+                Assert.Contains(originals(i), objects.ToArray())
+                Assert.Equal(places(i), originals(i).Location)
+            Next
+        Finally
+            form.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Sub SavedCardComesBackAfterNewAndAFileThatIsNoCardChangesNothing()
         Dim form As Form1 = ShowForm1()
         Dim file As String = IO.Path.GetTempFileName()
