@@ -133,10 +133,12 @@ Public Class CardCard
     Public Sub SaveAs(ByVal in_fileName As String)
         Dim stream As System.IO.FileStream = Nothing
         Try
-            stream = System.IO.File.OpenWrite(in_fileName)
+            stream = System.IO.File.Create(in_fileName)
             Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
             formatter.Serialize(stream, Clone)
         Catch e As Exception
+            ' The caller is told, so a card that was not written is not taken as saved.
+            Throw
 
         Finally
             If Not stream Is Nothing Then
@@ -150,6 +152,7 @@ Public Class CardCard
         Try
             stream = System.IO.File.OpenRead(in_fileName)
             Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            formatter.Binder = New CardFileBinder
             Load = CType(formatter.Deserialize(stream), CardCard)
         Catch e As Exception
 
@@ -206,4 +209,26 @@ Public Class CardCard
         End Set
     End Property
 
+End Class
+
+'Only the types of a card or of a saved shape may be read back from the file
+Friend NotInheritable Class CardFileBinder
+    Inherits System.Runtime.Serialization.SerializationBinder
+
+    Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+        ' Matching is by full type name only, as in ContactsBinder.
+        Dim allowed As Type() = {GetType(CardCard), GetType(CardCard.CardLook), GetType(CardCard.CardSide), _
+            GetType(CardImage), GetType(CardImage.Effects), GetType(CardImage.ShapeType), GetType(CardText), _
+            GetType(CardText.TextPath), GetType(CardContact), GetType(CardShape), GetType(ArcProperty), _
+            GetType(SerializableShape), GetType(ArrayList), GetType(Object()), GetType(Bitmap), GetType(Font), _
+            GetType(FontStyle), GetType(GraphicsUnit), GetType(Color), GetType(PointF), GetType(SizeF), _
+            GetType(Drawing2D.LinearGradientMode)}
+        For Each t As Type In allowed
+            If t.FullName = typeName Then
+                Return t
+            End If
+        Next
+        ' Throwing stops deserialization of the whole file.
+        Throw New System.Runtime.Serialization.SerializationException("Unexpected type in card or shape file: " & typeName)
+    End Function
 End Class

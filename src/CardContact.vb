@@ -45,8 +45,10 @@ Public Class CardContact
             .Font = Font
             .Format = Format
             .Layer = Layer
-            .Text = Text
             .Title = Title
+            .Text = Text
+            .Shadow = Shadow
+            .Path = Path
             .Rotation = Rotation
         End With
         Return obj

@@ -171,6 +171,7 @@ Public Class CardShape
         Try
             stream = System.IO.File.OpenRead(Application.StartupPath & "\Shape\" & in_name & ".dat")
             Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            formatter.Binder = New CardFileBinder
             Dim loadedShape As SerializableShape = CType(formatter.Deserialize(stream), SerializableShape)
             m_graphPath = loadedShape.GetPath()
         Catch e As Exception
@@ -187,10 +188,11 @@ Public Class CardShape
         Dim savedShape As SerializableShape = New SerializableShape(m_graphPath)
         Dim stream As System.IO.FileStream = Nothing
         Try
-            stream = System.IO.File.OpenWrite(in_fileName)
+            stream = System.IO.File.Create(in_fileName)
             Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
             formatter.Serialize(stream, savedShape)
         Catch e As Exception
+            Throw
 
         Finally
             If Not stream Is Nothing Then

@@ -48,7 +48,8 @@ Imports System.ComponentModel
 
     ''' <summary>
     ''' Shadow copies are drawn before the main text so it stays on top. Positive depth steps
-    ''' inward from the farthest copy; depth 3 draws at offsets (-3,3), (-2,2), (-1,1).
+    ''' inward from the farthest copy; depth 3 draws at offsets (-3,3), (-2,2), (-1,1), and depth -3
+    ''' at (3,3), (2,2), (1,1). Depth 0 draws no shadow.
     ''' </summary>
     Private Sub DrawDepth(ByVal in_graph As Graphics, ByVal in_pos As PointF, ByVal in_str As String)
         If m_depth > 0 Then
@@ -59,7 +60,7 @@ Imports System.ComponentModel
             End While
         Else
             Dim i As Integer = m_depth
-            While i <= 1
+            While i <= -1
                 in_graph.DrawString(in_str, m_font, New SolidBrush(m_shadow), in_pos.X - i, in_pos.Y - i)
                 i = i + 1
             End While

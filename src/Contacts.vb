@@ -47,13 +47,12 @@ End Class
     Public Sub Save()
         Dim stream As FileStream
         Try
-            ' FileMode.Create replaces any existing file; errors are swallowed, so a failed
-            ' save is silent.
+            ' FileMode.Create replaces any existing file; an error goes on to the caller.
             stream = File.Open(Application.StartupPath + "\Contacts.dat", FileMode.Create)
             Dim formatter As New BinaryFormatter
             formatter.Serialize(stream, Me)
         Catch ex As Exception
-            'Ignore
+            Throw
         Finally
             ' The stream stays Nothing when opening failed.
             If Not (stream Is Nothing) Then

@@ -113,7 +113,11 @@ Public Class Form1
 		Select Case ToolBar1.Buttons.IndexOf(e.Button)
 			Case 0
 				' save to disk
-				CardCanvas1.Save()
+				Try
+					CardCanvas1.Save()
+				Catch x As Exception
+					MessageBox.Show(x.Message)
+				End Try
 			Case 1
 				' search
 
@@ -163,7 +167,12 @@ Public Class Form1
 	End Sub
 
 	Private Sub mnuFileSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileSave.Click
-		CardCanvas1.Save()
+		' A card that could not be written is reported, not taken as saved.
+		Try
+			CardCanvas1.Save()
+		Catch x As Exception
+			MessageBox.Show(x.Message)
+		End Try
 
 	End Sub
 
@@ -181,7 +190,11 @@ Public Class Form1
 		If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Return
 		Dim myfile As String = SaveFileDialog1.FileName()
 		If myfile <> "" Then
-			CardCanvas1.Save(myfile)
+			Try
+				CardCanvas1.Save(myfile)
+			Catch x As Exception
+				MessageBox.Show(x.Message)
+			End Try
 		End If
 
 	End Sub

@@ -152,7 +152,8 @@ Public Class Form2
         Dim myRect As Rectangle
         p1 = startPoint
         p2 = New Point(lastX, lastY)
-        myRect = New Rectangle(p1.X, p1.Y, p2.X - p1.X, p2.Y - p1.Y)
+        ' The selection may have been dragged up or to the left of its start.
+        myRect = Rectangle.FromLTRB(Math.Min(p1.X, p2.X), Math.Min(p1.Y, p2.Y), Math.Max(p1.X, p2.X), Math.Max(p1.Y, p2.Y))
         ' Erase the last dashed frame before the screen is read, so the outline is not part of the
         ' captured image.
         ControlPaint.DrawReversibleFrame(myRect, Color.DimGray, _
@@ -173,7 +174,8 @@ Public Class Form2
         Dim myRect As Rectangle
         p1 = startPoint
         p2 = New Point(lastX, lastY)
-        myRect = New Rectangle(p1.X, p1.Y, p2.X - p1.X, p2.Y - p1.Y)
+        ' The selection may have been dragged up or to the left of its start.
+        myRect = Rectangle.FromLTRB(Math.Min(p1.X, p2.X), Math.Min(p1.Y, p2.Y), Math.Max(p1.X, p2.X), Math.Max(p1.Y, p2.Y))
         ' Erase the last dashed frame before the screen is read, so the outline is not part of the
         ' captured image.
         ControlPaint.DrawReversibleFrame(myRect, Color.DimGray, _

@@ -30,8 +30,13 @@ Public Class frmContact
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' With no list assigned, OK neither saves nor closes.
         If Not m_contacts Is Nothing Then
-            m_contacts.Save()
-            Me.Close()
+            ' A failed save is shown and the dialog stays open with the edits.
+            Try
+                m_contacts.Save()
+                Me.Close()
+            Catch x As Exception
+                MessageBox.Show(x.Message)
+            End Try
         End If
     End Sub
 
@@ -71,7 +76,9 @@ Public Class frmContact
     Private Sub txtFirst_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFirst.TextChanged
         If lstContact.SelectedItem Is Nothing Then Return
         CType(lstContact.SelectedItem, Contact).FirstName = txtFirst.Text
-        lstContact.Text = CType(lstContact.SelectedItem, Contact).ToString
+        ' A repaint shows the new name. Setting the list box text would select the first item with
+        ' that text, which can be another contact.
+        lstContact.Invalidate()
     End Sub
 
     Private Sub txtLast_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLast.TextChanged

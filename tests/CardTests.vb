@@ -116,6 +116,18 @@ Public Class CardTests
             form.CardCanvas1.LoadFile(file)
             Assert.Same(card, form.CardCanvas1.Card)
             Assert.Equal(1, card.BackObjects.Count)
+
+            ' A card file that holds a type no card is made of is not read.
+            Dim foreign As New CardCard
+            foreign.BackObjects.Add(New Hashtable())
+            Using stream As IO.Stream = IO.File.Create(file)
+                Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                formatter.Serialize(stream, foreign)
+            End Using
+            form.CardCanvas1.LoadFile(file)
+            Assert.Same(card, form.CardCanvas1.Card)
+
+            Assert.ThrowsAny(Of IO.IOException)(Sub() form.CardCanvas1.Save("/no/such/folder/card.mcp"))
         Finally
             form.Close()
             IO.File.Delete(file)

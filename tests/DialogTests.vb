@@ -72,8 +72,27 @@ Public Class DialogTests
             Dim left As ArrayList = New Contacts().ContactList
             Assert.Equal(1, left.Count)
             Assert.Equal("Ray,Bob", left(0).ToString())
+
+            ' Bob is renamed to the name a new entry shows; the edits after that stay his.
+            WithDialog(Of frmContact)(form.mnuToolsContacts, Sub(dialog)
+                                                                 dialog.btnNew.PerformClick()
+                                                                 dialog.lstContact.SelectedIndex = 1
+                                                                 dialog.txtMiddle.Text = "M"
+                                                                 dialog.txtLast.Text = "Doe"
+                                                                 dialog.txtFirst.Text = "John"
+                                                                 dialog.txtAddress.Text = "Here"
+                                                                 dialog.btnOK.PerformClick()
+                                                             End Sub)
+            For Each c As Contact In New Contacts().ContactList
+                Assert.Equal(c.Middle = "M", c.Address = "Here")
+            Next
+
+            IO.File.Delete(file)
+            IO.Directory.CreateDirectory(file)
+            Assert.ThrowsAny(Of Exception)(Sub() Call New Contacts().Save())
         Finally
             form.Close()
+            If IO.Directory.Exists(file) Then IO.Directory.Delete(file)
             IO.File.Delete(file)
         End Try
     End Sub
@@ -113,6 +132,20 @@ Public Class DialogTests
             Dim picture As Bitmap = CType(form.CardCanvas1.Selection, CardImage).Picture
             Assert.Equal(New Size(40, 30), picture.Size)
             Assert.Equal(Color.Red.ToArgb(), picture.GetPixel(10, 10).ToArgb())
+
+            ' The same region dragged up and to the left from its far corner.
+            capture.Location = New Point(350, 340)
+            Application.DoEvents()
+            capture.CaptureMode = True
+            Mouse(capture, "MouseDown", 5, 5)
+            Mouse(capture, "MouseMove", -35, -25)
+            Mouse(capture, "MouseUp", -35, -25)
+            capture.ContextMenuStrip.Close()
+            Application.DoEvents()
+            capture.ToolStripMenuCapture.PerformClick()
+            picture = CType(form.CardCanvas1.Selection, CardImage).Picture
+            Assert.Equal(New Size(40, 30), picture.Size)
+            Assert.Equal(Color.Red.ToArgb(), picture.GetPixel(35, 25).ToArgb())
             capture.Close()
         Finally
             red.Close()

@@ -154,6 +154,11 @@ Public Class ObjectTests
             Assert.False(HasColour(CanvasImage(form), Color.Red))
             SetInGrid(form.propCard.SelectedObject, "Color", "Red")
             Assert.True(HasColour(CanvasImage(form), Color.Red, New Rectangle(10, 10, 100, 30)))
+
+            SetInGrid(form.propCard.SelectedObject, "Shadow", "Blue")
+            Assert.False(HasColour(CanvasImage(form), Color.Blue))
+            SetInGrid(form.propCard.SelectedObject, "Depth", "2")
+            Assert.True(HasColour(CanvasImage(form), Color.Blue, New Rectangle(6, 10, 100, 34)))
         Finally
             form.Close()
         End Try
@@ -202,6 +207,8 @@ Public Class ObjectTests
             shape.Shape = "Oval"
             Assert.Equal(Color.White.ToArgb(), Pixel(form, 14, 14))
             Assert.Equal(Color.Red.ToArgb(), Pixel(form, 60, 60))
+
+            Assert.ThrowsAny(Of IO.IOException)(Sub() form.CardCanvas1.SaveShape("/no/such/folder/Oval.dat"))
         Finally
             form.Close()
             IO.Directory.Delete(folder, True)
@@ -217,6 +224,14 @@ Public Class ObjectTests
             Assert.Equal("Dear $FirstName$", contact.Text)
             contact.Format = "LastName"
             Assert.Equal("Dear $LastName$", contact.Text)
+
+            contact.Text = "Hello $LastName$"
+            contact.Shadow = Color.Blue
+            form.CardCanvas1.Copy()
+            form.CardCanvas1.Paste()
+            Dim copy As CardContact = form.CardCanvas1.Selection
+            Assert.Equal("Hello $LastName$", copy.Text)
+            Assert.Equal(Color.Blue, copy.Shadow)
         Finally
             form.Close()
         End Try
