@@ -319,6 +319,7 @@ Partial Friend Class CardCanvas
 
         Dim framePoints() As Point = m_selectedObj.GetFramePoints()
         Dim g As New System.Drawing.Drawing2D.GraphicsPath
+        Dim edgePen As New Pen(Color.Black, 4)
         ' Corners are tested first, so a point within 2 pixels of a corner always wins over an
         ' edge. The path keeps every line added so far, but earlier edges have already failed, so
         ' each test in effect checks only the newest edge. A 4 pixel pen gives about 2 pixels of
@@ -332,22 +333,22 @@ Partial Friend Class CardCanvas
             m_resizeMode = CardObject.enumResizeMode.Top
             Me.Cursor = Cursors.SizeNESW
         Else
-            If g.IsOutlineVisible(in_x, in_y, New Pen(Color.Black, 4)) Then
+            If g.IsOutlineVisible(in_x, in_y, edgePen) Then
                 m_resizeMode = CardObject.enumResizeMode.Top
                 Me.Cursor = Cursors.SizeNS
             Else
                 g.AddLine(framePoints(1), framePoints(2))
-                If g.IsOutlineVisible(in_x, in_y, New Pen(Color.Black, 4)) Then
+                If g.IsOutlineVisible(in_x, in_y, edgePen) Then
                     m_resizeMode = CardObject.enumResizeMode.Right
                     Me.Cursor = Cursors.SizeWE
                 Else
                     g.AddLine(framePoints(2), framePoints(3))
-                    If g.IsOutlineVisible(in_x, in_y, New Pen(Color.Black, 4)) Then
+                    If g.IsOutlineVisible(in_x, in_y, edgePen) Then
                         m_resizeMode = CardObject.enumResizeMode.Bottom
                         Me.Cursor = Cursors.SizeNS
                     Else
                         g.AddLine(framePoints(3), framePoints(0))
-                        If g.IsOutlineVisible(in_x, in_y, New Pen(Color.Black, 4)) Then
+                        If g.IsOutlineVisible(in_x, in_y, edgePen) Then
                             m_resizeMode = CardObject.enumResizeMode.Left
                             Me.Cursor = Cursors.SizeWE
                         Else
@@ -357,7 +358,8 @@ Partial Friend Class CardCanvas
                 End If
             End If
         End If
-
+        edgePen.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub CardCanvas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -588,7 +590,11 @@ Partial Friend Class CardCanvas
         ' that size replaces the old image, so everything has to be redrawn with Draw afterwards.
         picCanvas.Width = m_card.ScreenSize.Width * m_dpix
         picCanvas.Height = m_card.ScreenSize.Height * m_dpiy
+        Dim oldImage As Image = picCanvas.Image
         picCanvas.Image = New Bitmap(picCanvas.Width, picCanvas.Height)
+        If oldImage Is Nothing = False Then
+            oldImage.Dispose()
+        End If
 
         ' m_objects refers to the card's own list for the side shown, so adding or removing
         ' through m_objects changes the card itself. It has to be rebound whenever the card or
@@ -623,6 +629,7 @@ Partial Friend Class CardCanvas
                     e.Graphics.DrawLine(cardPen, m_card.ScreenSize.Width * m_dpix / 2, 0, m_card.ScreenSize.Width * m_dpix / 2, m_card.ScreenSize.Height * m_dpiy)
 
             End Select
+            cardPen.Dispose()
 
         Catch x As Exception
 

@@ -81,7 +81,8 @@ Public Class CardImage
         Dim path As New GraphicsPath
         path.AddRectangle(in_rect)
         path.AddEllipse(in_rect)
-        in_graph.FillPath(New SolidBrush(Drawing.Color.White), path)
+        in_graph.FillPath(Brushes.White, path)
+        path.Dispose()
     End Sub
 
     Public Sub New(ByVal in_location As PointF, ByVal in_size As SizeF)

@@ -15,7 +15,9 @@ Public Class CardRichText
 
     Public Sub Draw(ByVal in_location As PointF, ByVal in_graphics As Graphics)
 
-        in_graphics.DrawString(m_content, m_font, New SolidBrush(m_color), in_location.X, in_location.Y)
+        Dim brush As New SolidBrush(m_color)
+        in_graphics.DrawString(m_content, m_font, brush, in_location.X, in_location.Y)
+        brush.Dispose()
 
     End Sub
 

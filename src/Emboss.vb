@@ -30,8 +30,8 @@ Public Class Emboss
             For y As Integer = Pixely - 1 To Pixely + 1
 
                 'Check to make sure that the pixel we read is within the bounds of the image.
-                If (x > 0 And x < physicalDimension.Width) And _
-                    (y > 0 And y < physicalDimension.Height) Then
+                If (x >= 0 And x < physicalDimension.Width) And _
+                    (y >= 0 And y < physicalDimension.Height) Then
 
                     c = bmp.GetPixel(x, y)
                     greyscale = CInt((c.R * 0.33) + (c.G * 0.33) + (c.B * 0.33))

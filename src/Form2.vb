@@ -121,6 +121,9 @@ Public Class Form2
                 Me.Width, Me.Height \ 2)
         e.Graphics.DrawLine(myPen, Me.Width \ 2, 0, _
                 Me.Width \ 2, Me.Height)
+        If (CaptureMode) Then
+            myPen.Dispose()
+        End If
     End Sub
 
     Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, _

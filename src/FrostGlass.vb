@@ -24,8 +24,8 @@ Public Class FrostGlass
             For y As Integer = Pixely - CInt(Size.Height / 2) To Pixely + CInt(Size.Height / 2) - 1
 
                 'Check to make sure that the pixel we read is within the bounds of the image.
-                If (x > 0 And x < physicalDimension.Width) And _
-                    (y > 0 And y < physicalDimension.Height) Then
+                If (x >= 0 And x < physicalDimension.Width) And _
+                    (y >= 0 And y < physicalDimension.Height) Then
 
                     'Add the color to the list
                     colorlist.Add(bmp.GetPixel(x, y))
@@ -33,7 +33,7 @@ Public Class FrostGlass
             Next
         Next
 
-        Dim p1 As Integer = m_random.Next(0, colorlist.Count - 1)
+        Dim p1 As Integer = m_random.Next(0, colorlist.Count)
         c = colorlist(p1)
         Return c
     End Function

@@ -26,8 +26,8 @@ Public Class OilPainting
             For y As Integer = Pixely - CInt(Size.Height / 2) To Pixely + CInt(Size.Height / 2) - 1
 
                 'Check to make sure that the pixel we read is within the bounds of the image.
-                If (x > 0 And x < physicalDimension.Width) And _
-                    (y > 0 And y < physicalDimension.Height) Then
+                If (x >= 0 And x < physicalDimension.Width) And _
+                    (y >= 0 And y < physicalDimension.Height) Then
 
                     'Add the color to the list
                     colorlist.Add(bmp.GetPixel(x, y))
