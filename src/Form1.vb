@@ -112,12 +112,8 @@ Public Class Form1
 		' (2, 6 and 12). Reordering or inserting buttons shifts every case.
 		Select Case ToolBar1.Buttons.IndexOf(e.Button)
 			Case 0
-				' save to disk
-				Try
-					CardCanvas1.Save()
-				Catch x As Exception
-					MessageBox.Show(x.Message)
-				End Try
+				' save to disk, as Card > Save does
+				mnuFileSave.PerformClick()
 			Case 1
 				' search
 
