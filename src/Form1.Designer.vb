@@ -67,7 +67,7 @@ Partial Class Form1
 	Friend WithEvents mnuFilePrintPreview As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuInsertPicture As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuInsertShape As System.Windows.Forms.MenuItem
-	Friend WithEvents mnuInserShape As System.Windows.Forms.MenuItem
+	Friend WithEvents mnuInsertText As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuInsertContact As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEffect As System.Windows.Forms.MenuItem
 	Friend WithEvents mnuEffectDesaturate As System.Windows.Forms.MenuItem
@@ -114,7 +114,7 @@ Partial Class Form1
 		Me.MenuItem11 = New System.Windows.Forms.MenuItem
 		Me.mnuInsertPicture = New System.Windows.Forms.MenuItem
 		Me.mnuInsertShape = New System.Windows.Forms.MenuItem
-		Me.mnuInserShape = New System.Windows.Forms.MenuItem
+		Me.mnuInsertText = New System.Windows.Forms.MenuItem
 		Me.mnuInsertContact = New System.Windows.Forms.MenuItem
 		Me.mnuInsertScreen = New System.Windows.Forms.MenuItem
 		Me.mnuEffect = New System.Windows.Forms.MenuItem
@@ -272,7 +272,7 @@ Partial Class Form1
 		'MenuItem11
 		'
 		Me.MenuItem11.Index = 2
-		Me.MenuItem11.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuInsertPicture, Me.mnuInsertShape, Me.mnuInserShape, Me.mnuInsertContact, Me.mnuInsertScreen})
+		Me.MenuItem11.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuInsertPicture, Me.mnuInsertShape, Me.mnuInsertText, Me.mnuInsertContact, Me.mnuInsertScreen})
 		Me.MenuItem11.Text = "Insert"
 		'
 		'mnuInsertPicture
@@ -285,10 +285,10 @@ Partial Class Form1
 		Me.mnuInsertShape.Index = 1
 		Me.mnuInsertShape.Text = "Shape"
 		'
-		'mnuInserShape
+		'mnuInsertText
 		'
-		Me.mnuInserShape.Index = 2
-		Me.mnuInserShape.Text = "Text"
+		Me.mnuInsertText.Index = 2
+		Me.mnuInsertText.Text = "Text"
 		'
 		'mnuInsertContact
 		'

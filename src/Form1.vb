@@ -81,7 +81,7 @@ Public Class Form1
 		m_pageNum = m_pageNum + 1
 	End Sub
 
-	Private Sub MenuIleOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpen.Click
+	Private Sub mnuFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpen.Click
 
 	End Sub
 
@@ -94,7 +94,7 @@ Public Class Form1
 		Me.Close()
 	End Sub
 
-	Private Sub MenuItem33_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToolsContacts.Click
+	Private Sub mnuToolsContacts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToolsContacts.Click
 		Dim myForm As frmContact = New frmContact
 		myForm.Contacts = New Contacts
 		myForm.ShowDialog()
@@ -257,10 +257,7 @@ Public Class Form1
 		CardCanvas1.AddObject(CardCanvas.enumObjectType.Shape)
 	End Sub
 
-	''' <summary>
-	''' This is the Insert &gt; Text item, so it adds a text object.
-	''' </summary>
-	Private Sub mnuInserShape_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInserShape.Click
+	Private Sub mnuInsertText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInsertText.Click
 		CardCanvas1.AddObject(CardCanvas.enumObjectType.Text)
 	End Sub
 

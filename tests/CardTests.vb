@@ -7,7 +7,7 @@ Public Class CardTests
     Sub InsertMenuAddsEachObjectSelectedAtTenTen()
         Dim form As Form1 = ShowForm1()
         Try
-            Dim items() As MenuItem = {form.mnuInsertPicture, form.mnuInsertShape, form.mnuInserShape}
+            Dim items() As MenuItem = {form.mnuInsertPicture, form.mnuInsertShape, form.mnuInsertText}
             Dim types() As Type = {GetType(CardImage), GetType(CardShape), GetType(CardText)}
             For i As Integer = 0 To 2
                 items(i).PerformClick()
@@ -99,7 +99,7 @@ Public Class CardTests
         Try
             form.CardCanvas1.Card.Author = "Ann"
             form.CardCanvas1.Card.Fold = CardCard.CardLook.Horizontal
-            form.mnuInserShape.PerformClick()
+            form.mnuInsertText.PerformClick()
             CType(form.CardCanvas1.Selection, CardText).Text = "Hello"
             form.CardCanvas1.Save(file)
 

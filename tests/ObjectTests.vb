@@ -104,7 +104,7 @@ Public Class ObjectTests
             Assert.Same(picture, form.CardCanvas1.HitTest(100, 70))
             Assert.Null(form.CardCanvas1.HitTest(200, 70))
 
-            form.mnuInserShape.PerformClick()
+            form.mnuInsertText.PerformClick()
             Dim text As CardObject = form.CardCanvas1.Selection
             text.Location = New PointF(450, 20)
             text.Rotation = 90
@@ -150,7 +150,7 @@ Public Class ObjectTests
     Sub ChangingTheSelectedTextsColourRedrawsTheCanvas()
         Dim form As Form1 = ShowForm1()
         Try
-            form.mnuInserShape.PerformClick()
+            form.mnuInsertText.PerformClick()
             Assert.False(HasColour(CanvasImage(form), Color.Red))
             SetInGrid(form.propCard.SelectedObject, "Color", "Red")
             Assert.True(HasColour(CanvasImage(form), Color.Red, New Rectangle(10, 10, 100, 30)))
@@ -178,7 +178,7 @@ Public Class ObjectTests
             form.mnuEffectDesaturate.PerformClick()
             Assert.Equal(Color.FromArgb(59, 59, 59).ToArgb(), bmp.GetPixel(0, 1).ToArgb())
 
-            For Each insert As MenuItem In New MenuItem() {form.mnuInsertShape, form.mnuInserShape}
+            For Each insert As MenuItem In New MenuItem() {form.mnuInsertShape, form.mnuInsertText}
                 insert.PerformClick()
                 Dim obj As CardObject = form.CardCanvas1.Selection
                 form.mnuEffectInvert.PerformClick()
