@@ -249,7 +249,7 @@ Partial Friend Class CardCanvas
     ''' stays on screen.
     ''' </summary>
     Private Sub DrawMovingBox(ByVal x As Integer, ByVal y As Integer)
-        Dim obj As CardObject, i As Integer
+        Dim obj As CardObject
         If TypeOf m_selectedObj Is CardSelection = False Then
             DrawReversibleLines(m_selectedObj.GetMovingFramePoints(m_endX - m_startPoint.X, m_endY - m_startPoint.Y), Color.DimGray)
             m_endX = x
@@ -257,8 +257,6 @@ Partial Friend Class CardCanvas
             DrawReversibleLines(m_selectedObj.GetMovingFramePoints(m_endX - m_startPoint.X, m_endY - m_startPoint.Y), Color.DimGray)
 
         Else
-            i = m_endX
-            i = m_endY
             For Each obj In CType(m_selectedObj, CardSelection).SelectedObjects
                 DrawReversibleLines(obj.GetMovingFramePoints(m_endX - m_startPoint.X, m_endY - m_startPoint.Y), Color.DimGray)
                 DrawReversibleLines(obj.GetMovingFramePoints(x - m_startPoint.X, y - m_startPoint.Y), Color.DimGray)
