@@ -192,7 +192,7 @@ Imports System.ComponentModel
                 ByVal in_size As System.Drawing.SizeF, _
                 ByVal start As Decimal, ByVal in_sweep As Decimal)
         Dim chars As Char() = m_content.ToCharArray()
-        Dim Increment, current, charLocX, charLocY, textHeight As Decimal
+        Dim circumference, current, charLocX, charLocY, lengthPerDegree As Decimal
         Dim lngRadius, radius As Integer
 
         ' This value is both the horizontal centre offset and the horizontal radius; width 200
@@ -200,23 +200,22 @@ Imports System.ComponentModel
         Dim circleX As Integer = (in_size.Width / 2) - m_font.Size
         Dim circleY As Integer = (in_size.Height / 2)
         radius = (in_size.Height / 2) - m_font.Size
-        lngRadius = Convert.ToInt32(circleX)
+        lngRadius = circleX
 
         ' Circumference of the horizontal circle, then its length per degree; radius 88 gives
         ' about 552.9 and 1.54.
-        Increment = Convert.ToDecimal(2.0 * Math.PI * lngRadius)
-        textHeight = Convert.ToSingle(Increment) / 360
+        circumference = 2.0 * Math.PI * lngRadius
+        lengthPerDegree = Convert.ToSingle(circumference) / 360
 
         Dim i As Integer
         ' The start is pulled back by one font size in degrees, about 7.8 in that example,
         ' giving 187.8.
-        current = Convert.ToSingle(start) - m_font.Size / Convert.ToSingle(textHeight)
+        current = Convert.ToSingle(start) - m_font.Size / Convert.ToSingle(lengthPerDegree)
 
         For i = 0 To chars.GetUpperBound(0)
-            Dim rads As Decimal = CType(((current) / 180) * Math.PI, Decimal)
+            Dim rads As Decimal = current / 180 * Math.PI
             charLocX = Math.Cos(rads) * lngRadius
             charLocY = Math.Sin(rads) * radius * -1
-            Dim charLocY2 As Decimal = Math.Sin(rads) * radius
 
             ' Translate to the character's spot and draw at the origin; resetting after each
             ' character keeps translations from piling up.
