@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports System.Drawing.drawing2d
+Imports System.Drawing.Drawing2D
 
 <Serializable()> _
 Public Class CardImage

@@ -38,7 +38,7 @@ Public Class FrostGlass
         Return c
     End Function
 
-    Private Sub FrostGlassImage(ByVal in_image As Image, blurSize As Size)
+    Private Sub FrostGlassImage(ByVal in_image As Image, ByVal blurSize As Size)
 
         Dim bmp As Bitmap = CType(in_image, Bitmap)
         Dim bmp_clone As Bitmap = CType(in_image.Clone, Bitmap)

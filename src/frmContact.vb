@@ -112,9 +112,7 @@ Public Class frmContact
         ' This must come first: once the list box drops the item, SelectedItem no longer refers to
         ' it.
         m_contacts.ContactList.Remove(lstContact.SelectedItem)
-        With CType(lstContact.SelectedItem, Contact)
-            lstContact.Items.Remove(CType(lstContact.SelectedItem, Contact))
-        End With
+        lstContact.Items.Remove(lstContact.SelectedItem)
         ' This fires SelectedIndexChanged, which blanks the edit fields.
         lstContact.SelectedItem = Nothing
     End Sub
