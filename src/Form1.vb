@@ -86,8 +86,7 @@ Public Class Form1
 	End Sub
 
 	Private Sub CardCanvas1_CursorPosition(ByVal x As Integer, ByVal y As Integer) Handles CardCanvas1.CursorPosition
-		' Panels(1) is panelPosition, the second panel added to the status bar.
-		StatusBar1.Panels(1).Text = "x=" & x & ", y=" & y
+		panelPosition.Text = "x=" & x & ", y=" & y
 	End Sub
 
 	Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
@@ -280,12 +279,10 @@ Public Class Form1
 		Select Case in_mode
 			Case CardCanvas.enumDrawMode.Draw
 			Case CardCanvas.enumDrawMode.Select
-				' Indexes 8, 9, 10 and 13 are the picture, shape, text and airbrush buttons. They
-				' must track the toolbar order just like the click handler.
-				ToolBar1.Buttons(8).Pushed = False
-				ToolBar1.Buttons(9).Pushed = False
-				ToolBar1.Buttons(10).Pushed = False
-				ToolBar1.Buttons(13).Pushed = False
+				barPic.Pushed = False
+				barShape.Pushed = False
+				barText.Pushed = False
+				barAirbrush.Pushed = False
 			Case CardCanvas.enumDrawMode.Airbrush
 		End Select
 	End Sub
